@@ -102,6 +102,7 @@ Partial Class IP_RoomBooking
                 _genscript.RunScript(Me, "$('#btnDelete').attr('disabled','disabled');", True)
                 _genscript.RunScript(Me, "$('#btnClear').removeAttr('disabled','disabled');", True)
             End If
+            _genscript.RunScript(Me, "SetRoomTypes(" & New System.Web.Script.Serialization.JavaScriptSerializer().Serialize(_dt.Rows.Cast(Of DataRow).ToDictionary(Function(r) r("RT_CODE").ToString, Function(r) r("RTC_DESC").ToString)) & ");", True)
         End If
 
         EditDelRights()
@@ -191,7 +192,7 @@ Partial Class IP_RoomBooking
         End If
 
         Dim bookcount As Integer = 0
-        bookcount = _IPAdmissionBLL.checkRoomBooking(_patNo, dtResDate)
+        bookcount = _IPAdmissionBLL.checkRoomBooking(_patNo, dtResDate, _Slno)
         If bookcount > 0 Then
             _genscript.RunScript(Me, "ShowError('Warning','Patient already Booked for this Date');", False)
             Return

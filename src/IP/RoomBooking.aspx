@@ -1,4 +1,4 @@
-<%@ Page Language="VB" AutoEventWireup="false" Inherits="IP_RoomBooking" CodeFile="RoomBooking.aspx.vb" %>
+<%@ Page Language="VB" AutoEventWireup="false" Inherits="IP_RoomBooking" CodeBehind="RoomBooking.aspx.vb" %>
 
 <!DOCTYPE html PUBLIC "-//W3C//DTD XHTML 1.0 Transitional//EN" "http://www.w3.org/TR/xhtml1/DTD/xhtml1-transitional.dtd">
 
@@ -50,7 +50,7 @@
                 </ProgressTemplate>
             </asp:UpdateProgress>
 
-        <asp:UpdatePanel ID="UpdatePanelRoomBooking" runat="server" UpdateMode="Conditional" style="height:100%;">
+        <asp:UpdatePanel ID="UpdatePanelRoomBooking" runat="server" UpdateMode="Conditional">
             
             <ContentTemplate>
                
