@@ -3,7 +3,7 @@
 # ./run.sh start: the same without the tests; the site keeps running.
 set -e
 cd "$(dirname "$0")"
-packages="mono-devel mono-fastcgi-server4 nginx-light mariadb-server chromium chromium-driver"
+packages="curl mono-devel mono-fastcgi-server4 nginx-light mariadb-server chromium chromium-driver"
 if ! dpkg -s $packages >/dev/null 2>&1; then
     apt-get update
     DEBIAN_FRONTEND=noninteractive apt-get install -y --no-install-recommends $packages
