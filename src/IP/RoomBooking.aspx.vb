@@ -52,7 +52,7 @@ Partial Class IP_RoomBooking
                     hdSlno.Value = _dtRoomBooking.Rows(0).Item("BK_SLNO").ToString
 
                     ddlDoctor.SelectedValue = _dtRoomBooking.Rows(0).Item("do_code").ToString
-                    ddlReason.SelectedValue = _dtRoomBooking.Rows(0).Item("RS_CODE").ToString
+                    ddlReason.SelectedValue = If(_dtRoomBooking.Rows(0).Item("RS_CODE").ToString = "", "0", _dtRoomBooking.Rows(0).Item("RS_CODE").ToString)
                     hdSaveMode.Value = "E"
                     _genscript.RunScript(Me, "$('#txtName').attr('disabled','disabled');", True)
                     _genscript.RunScript(Me, "$('#txtPatientNo').attr('disabled','disabled');", True)
@@ -220,7 +220,7 @@ Partial Class IP_RoomBooking
                 _genscript.RunScript(Me, "$('#btSave').removeAttr('disabled','disabled');", False)
             End If
         End If
-        ClearValues()
+        If IsOk Then ClearValues()
     End Sub
     Protected Sub btnPatName_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnPatName.Click
 
