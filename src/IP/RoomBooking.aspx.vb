@@ -120,15 +120,15 @@ Partial Class IP_RoomBooking
         If ddlReason.SelectedValue <> "0" Then
             _reasoncode = ddlReason.SelectedValue.ToString()
         End If
-        Dim _c As String = txtResDate.Text
+        Dim _resDate As String = txtResDate.Text
         Dim dtResDate As DateTime
-        _genscript.ConvertToDate(_c, dtResDate, "dd/MM/yyyy")
+        _genscript.ConvertToDate(_resDate, dtResDate, "dd/MM/yyyy")
 
         Dim hocode As String = CType(Session.Item("HoCode"), String)
         Dim _loginDate As String = System.DateTime.Now.ToString("dd/MM/yyyy hh:mm:ss tt", CultureInfo.InvariantCulture)
         Dim _loginDt As DateTime
         _genscript.ConvertToDate(_loginDate, _loginDt, "dd/MM/yyyy hh:mm:ss tt")
-        Dim _p As String = hdSaveMode.Value
+        Dim _saveMode As String = hdSaveMode.Value
 
 
         Dim _Slno As String = hdSlno.Value
@@ -173,7 +173,7 @@ Partial Class IP_RoomBooking
             Return
         End If
 
-        If _c = "" Then
+        If _resDate = "" Then
             _genscript.RunScript(Me, "ShowError('Warning','Please select  Reservation date');", False)
             txtResDate.Focus()
             Return
@@ -183,9 +183,9 @@ Partial Class IP_RoomBooking
         Dim dtResDate1 As DateTime
         _genscript.ConvertToDate(txtResDate.Text, dtResDate1, "dd/MM/yyyy")
         Dim currentdate = System.DateTime.Now.ToString("dd/MM/yyyy", CultureInfo.InvariantCulture)
-        Dim currentdate1 As DateTime
-        _genscript.ConvertToDate(currentdate, currentdate1, "dd/MM/yyyy")
-        If dtResDate1 < currentdate1 Then
+        Dim currentDt As DateTime
+        _genscript.ConvertToDate(currentdate, currentDt, "dd/MM/yyyy")
+        If dtResDate1 < currentDt Then
             _genscript.RunScript(Me, "ShowError('Warning','Cannot Book for Previous Date');", False)
             txtResDate.Focus()
             Return
@@ -202,8 +202,8 @@ Partial Class IP_RoomBooking
         _genscript.RunScript(Me, "$('#btSave').attr('disabled','disabled'); ", False)
         Dim IsOk As Boolean
 
-        IsOk = _IPAdmissionBLL.SaveRoomBooking(_patNo, _name, _roomtypeCode, _doctorcode, _reasoncode, dtResDate, hocode, _loginDt, _p, _Slno)
-        If _p = "S" Then
+        IsOk = _IPAdmissionBLL.SaveRoomBooking(_patNo, _name, _roomtypeCode, _doctorcode, _reasoncode, dtResDate, hocode, _loginDt, _saveMode, _Slno)
+        If _saveMode = "S" Then
             If IsOk Then
                 _genscript.RunScript(Me, "ShowError('Info','Data Saved Successfully');", False)
                 _genscript.RunScript(Me, "$('#btSave').removeAttr('disabled','disabled');", False)
@@ -211,7 +211,7 @@ Partial Class IP_RoomBooking
                 _genscript.RunScript(Me, "ShowError('Warning','Data Could not Saved');", False)
                 _genscript.RunScript(Me, "$('#btSave').removeAttr('disabled','disabled');", False)
             End If
-        ElseIf _p = "E" Then
+        ElseIf _saveMode = "E" Then
             If IsOk Then
                 _genscript.RunScript(Me, "ShowError('Info','Data Updated Successfully');", False)
                 _genscript.RunScript(Me, "$('#btSave').removeAttr('disabled','disabled');", False)
