@@ -16,12 +16,11 @@ Partial Class IP_RoomBooking
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         _genscript.RunScript(Me, " DrawPicker();", True)
         If Not IsPostBack Then
-            Dim _dtDoctor As New DataTable()
-            Dim _dtReason As New DataTable()
+            Dim _dtDoctor As DataTable
+            Dim _dtReason As DataTable
             Dim hocode As String = CType(Session.Item("HoCode"), String)
-            If CType(Request("Slno"), String) <> "" Then
-                Dim _dtRoomBooking As New DataTable()
-                _dtRoomBooking = _IPAdmissionBLL.GetRoomBookingData(CType(Request("Slno"), String))
+            If Request("Slno") <> "" Then
+                Dim _dtRoomBooking As DataTable = _IPAdmissionBLL.GetRoomBookingData(Request("Slno"))
                 _dt = _IPAdmissionBLL.GetRoomType(hocode)
                 _dtDoctor = _IPAdmissionBLL.GetDoctorList(hocode)
                 ddlDoctor.DataSource = _dtDoctor
@@ -118,7 +117,7 @@ Partial Class IP_RoomBooking
         End If
         Dim _reasoncode As String = ""
         If ddlReason.SelectedValue <> "0" Then
-            _reasoncode = ddlReason.SelectedValue.ToString()
+            _reasoncode = ddlReason.SelectedValue
         End If
         Dim _resDate As String = txtResDate.Text
         Dim dtResDate As DateTime
@@ -180,12 +179,10 @@ Partial Class IP_RoomBooking
         End If
 
 
-        Dim dtResDate1 As DateTime
-        _genscript.ConvertToDate(txtResDate.Text, dtResDate1, "dd/MM/yyyy")
         Dim currentdate = System.DateTime.Now.ToString("dd/MM/yyyy", CultureInfo.InvariantCulture)
         Dim currentDt As DateTime
         _genscript.ConvertToDate(currentdate, currentDt, "dd/MM/yyyy")
-        If dtResDate1 < currentDt Then
+        If dtResDate < currentDt Then
             _genscript.RunScript(Me, "ShowError('Warning','Cannot Book for Previous Date');", False)
             txtResDate.Focus()
             Return
@@ -259,14 +256,12 @@ Partial Class IP_RoomBooking
         Dim hocode As String = CType(Session.Item("HoCode"), String)
         Dim _loginDate As String
         Dim dtResDate As DateTime
-        Dim _m As String = hdSlno.Value
         _loginDate = System.DateTime.Now.ToString("dd/MM/yyyy hh:mm:ss tt")
         Dim _loginDt As DateTime
         _genscript.ConvertToDate(_loginDate, _loginDt, "dd/MM/yyyy hh:mm:ss tt")
         Dim IsOk As Boolean
-        Dim _c As String = txtResDate.Text
-        _genscript.ConvertToDate(_c, dtResDate, "dd/MM/yyyy")
-        IsOk = _IPAdmissionBLL.SaveRoomBooking("", "", "", "", "", dtResDate, hocode, _loginDt, "D", _m)
+        _genscript.ConvertToDate(txtResDate.Text, dtResDate, "dd/MM/yyyy")
+        IsOk = _IPAdmissionBLL.SaveRoomBooking("", "", "", "", "", dtResDate, hocode, _loginDt, "D", hdSlno.Value)
 
         If IsOk Then
             _genscript.RunScript(Me, "ShowError('Info','Data deleted successfully');", False)
@@ -301,10 +296,9 @@ Partial Class IP_RoomBooking
     Private Sub EditDelRights()
         Dim _objMenuBll As New MenuBLL()
         Dim dtp As New DataTable()
-        Dim rights As New UserRightsDto
         Dim sb As New StringBuilder()
         Dim usp As New UserProfileDAL
-        rights = usp.GetUserRightsByUniqueid(Session.Item("UserCode"), "IP", "ROOMBOOKING", Session.Item("HoCode"))
+        Dim rights As UserRightsDto = usp.GetUserRightsByUniqueid(Session.Item("UserCode"), "IP", "ROOMBOOKING", Session.Item("HoCode"))
         If (hdSlno.Value <> "") Then
             If rights.Edit = True Then
                 btSave.Visible = True
