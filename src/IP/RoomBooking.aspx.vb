@@ -2,7 +2,6 @@ Imports Cylaza.Sysatro.CAS.SqlDataLayer
 Imports Cylaza.Sysatro.CAS.Domain
 Imports Cylaza.Sysatro.CAS.Core
 Imports System.Globalization
-Imports System.Text
 Imports System.Web.UI
 
 Partial Class IP_RoomBooking
@@ -11,7 +10,6 @@ Partial Class IP_RoomBooking
     Dim _dt As New DataTable
     Private _genscript As New GenFunction()
     Private _IPAdmissionBLL As New IPAdmissionBLL()
-    Private _BillingBLL As New BillingBLL()
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         _genscript.RunScript(Me, " DrawPicker();", True)
@@ -294,9 +292,6 @@ Partial Class IP_RoomBooking
     End Sub
 
     Private Sub EditDelRights()
-        Dim _objMenuBll As New MenuBLL()
-        Dim dtp As New DataTable()
-        Dim sb As New StringBuilder()
         Dim usp As New UserProfileDAL
         Dim rights As UserRightsDto = usp.GetUserRightsByUniqueid(Session.Item("UserCode"), "IP", "ROOMBOOKING", Session.Item("HoCode"))
         If (hdSlno.Value <> "") Then

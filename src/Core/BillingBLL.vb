@@ -1,4 +1,0 @@
-Namespace Cylaza.Sysatro.CAS.Core
-    Public Class BillingBLL
-    End Class
-End Namespace
